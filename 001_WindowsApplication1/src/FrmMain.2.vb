@@ -1,0 +1,11 @@
+Imports System.Data.OleDb
+
+
+Partial Public Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows Form Designer generated code "
+
+#End Region
+
+End Class

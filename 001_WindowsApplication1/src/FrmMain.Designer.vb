@@ -1,0 +1,56 @@
+Partial Class FrmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuRemindersSetting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuStart As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuBackupCalendar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCompressionCalendar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRestoreCalendar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLanguage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolBar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuStatusBar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCZ As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEN As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuES As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuIT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSK As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuContextHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUpdate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuText As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuUndo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuRedo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPaste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSelectAll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSetEventType As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSetEventAttribute As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuNavigationPane As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLeft As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuMakeUCase As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMakeLCase As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusBar As System.Windows.Forms.StatusStrip
+    Friend WithEvents StatusBarRemindersActual As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusBarFullPath As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ContextMenuPanelRight As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuCalendarSelectShow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWeekShow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSmallMonthlyCalendar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu1month As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu2months As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu3months As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAnalogClock As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Clock1 As AnalogClock.Clock
+    Friend WithEvents ContextMenuAnalogClock As System.Windows.Forms.ContextMenuStrip
+End Class
