@@ -10,10 +10,6 @@ Partial Module [Global]
 
 #Region "Constants"
 
-    ''' <summary>
-    ''' Also used as translation text id 48; the attribute ids must run 48 to 58 without gaps.
-    ''' </summary>
-    Public Const cStart As Integer = 48
 
 #End Region
 

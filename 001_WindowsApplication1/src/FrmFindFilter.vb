@@ -1,0 +1,3 @@
+Public Class FrmFindFilter
+
+End Class

@@ -1,0 +1,3 @@
+Public Class FrmFreeWin
+
+End Class

@@ -1,0 +1,3 @@
+Public Class FrmReminders
+
+End Class

@@ -1,0 +1,6 @@
+Imports System.Windows.Forms
+
+Public Class ImageComboBox
+    Inherits ComboBox
+
+End Class
