@@ -149,7 +149,7 @@ Partial Public Class FrmMain
     End Sub
 #End Region
 
-    Private Sub CalendarControl_SelectionChanged(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_SelectionChangedEvent)
+    Private Sub CalendarControl_SelectionChanged(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_SelectionChangedEvent) Handles CalendarControl.SelectionChanged
         ' Any exception here is discarded.
         Try
             ' The week number is not updated while the form is disabled or the selection is

@@ -58,17 +58,17 @@ Partial Public Class FrmMain
         SetNavigationPaneObjects(0, True)
     End Sub
 
-    Private Sub ContextMenuPanelRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCalendarSelectShow.Click, mnuWeekShow.Click, mnuAnalogClock.Click
+    Private Sub ContextMenuPanelRight_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCalendarSelectShow.Click, mnuWeekShow.Click, mnuAnalogClock.Click, mnuSecondHand.Click
         ' This passes the opposite of the item's current check state.
         SetNavigationPaneObjects(sender.Tag, Not sender.Checked)
     End Sub
 
-    Private Sub AnalogClock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AnalogClock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBigAnalogClock.Click, mnuSmallAnalogClock.Click
         Save2Config(sender.OwnerItem.Tag, sender.Tag, "VALUES2.CFG")
         SetNavigationPaneObjects(0, True)
     End Sub
 
-    Private Sub mnuColorAnalogClock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuColorAnalogClock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuColorAnalogClock.Click
         Try
             ' The colour is stored as an ARGB integer, so FromArgb here and ToArgb on save
             ' round-trip it.
@@ -83,7 +83,7 @@ Partial Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub ContextMenuColor_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ContextMenuColor_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuColor.Opening
         For Each mnu In sender.Items
             ' Only the item whose Tag equals the value stored for the opening control's Tag is
             ' checked.
@@ -91,7 +91,7 @@ Partial Public Class FrmMain
         Next
     End Sub
 
-    Private Sub mnuControlText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuControlText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuControlText.Click, mnuGrayText.Click
         Save2Config(sender.Owner.SourceControl.Tag, sender.Tag, "VALUES2.CFG")
         SetForeColor()
     End Sub

@@ -16,7 +16,7 @@ Partial Public Class FrmMain
 		End If
 	End Sub
 
-	Private Sub FrmMain_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+	Private Sub FrmMain_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 		Try
 			If AppStarted Then
 				Dim lConfirm As Boolean
@@ -51,7 +51,7 @@ Partial Public Class FrmMain
 		End Try
 	End Sub
 
-	Private Sub FrmMain_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+	Private Sub FrmMain_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 		Try
 			If AppStarted Then
 				If Not IsNothing(gCalendarData) AndAlso gCalendarData.IsOpen Then gCalendarData.Close()
@@ -156,7 +156,7 @@ Partial Public Class FrmMain
 		gTimerTrayBar.Stop()
 	End Sub
 
-	Private Sub FrmMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub FrmMain_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 		Try
 			If AppId AndAlso Not IsStartEndTrial(True) Then
 				Visible = Not AutomatStart

@@ -24,15 +24,15 @@ Partial Public Class FrmMain
 
     End Sub
 
-    Private Sub CmbActualCalendar_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub CmbActualCalendar_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CmbActualCalendar.MouseClick
         CalendarChoiceByMouse = True
     End Sub
-    Private Sub CmbActualCalendar_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
+    Private Sub CmbActualCalendar_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles CmbActualCalendar.PreviewKeyDown
         CalendarChoiceByMouse = False
     End Sub
 
     ' --- změna kalendáře ---
-    Public Sub CmbActualCalendar_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub CmbActualCalendar_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmbActualCalendar.SelectedIndexChanged
 
         Try
             If Me.Enabled Then
@@ -65,7 +65,7 @@ Partial Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub FrmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Try
             If Me.Visible Then
                 ' StartWinState 1 equals FormWindowState.Minimized. On the first resize to another
@@ -97,7 +97,7 @@ Partial Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub FrmMain_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FrmMain_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
         Try
             ' Location follows the same rule as size and is saved only in the Normal state.
             If Me.Visible AndAlso Me.WindowState = FormWindowState.Normal AndAlso _
@@ -315,7 +315,7 @@ Partial Public Class FrmMain
 
 #Region " View "
 
-    Private Sub CalendarControl_ViewChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CalendarControl_ViewChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CalendarControl.ViewChanged
         Try
             ' View changes are ignored while the form is disabled or the current calendar file is
             ' missing.

@@ -182,10 +182,40 @@ Partial Public Class FrmMain
             AlertError(ex, Nothing)
         End Try
     End Sub
+    ''' <summary>
+    ''' Opens pEvent (Nothing: ContextEvent) in an edit window, as NewFrmEvent does for a new event. A
+    ''' visible window on the same event is brought forward instead; if so, pClearEvent clears
+    ''' ContextEvent, leaving the event to that window. pOpenedOnly opens no new window.
+    ''' </summary>
+    Public Sub EditFrmEvent(ByVal pOpenedOnly As Boolean, ByVal pEvent As Object, ByVal pClearEvent As Boolean)
+        If IsNothing(pEvent) Then pEvent = ContextEvent
+        If IsNothing(pEvent) Then Exit Sub
+        ' The window of a recurring event is tagged with its master event's id (CloseOpenedEvents).
+        Dim vId As Integer = If(pEvent.RecurrenceState = XtremeCalendarControl.CalendarEventRecurrenceState.xtpCalendarRecurrenceNotRecurring, pEvent.Id, pEvent.RecurrencePattern.MasterEventId)
+        Dim X As Integer
+        For X = 0 To CountEditEvents
+            If Not IsNothing(FrmEditEvent(X)) AndAlso FrmEditEvent(X).Visible AndAlso FrmEditEvent(X).Tag = vId AndAlso FrmEditEvent(X).EditingEvent.RecurrenceState = pEvent.RecurrenceState Then
+                FrmEditEvent(X).Activate()
+                If pClearEvent Then ContextEvent = Nothing
+                Exit Sub
+            End If
+        Next
+        If pOpenedOnly Then Exit Sub
+        For X = 0 To CountEditEvents
+            If IsNothing(FrmEditEvent(X)) OrElse Not FrmEditEvent(X).Visible Then Exit For
+        Next
+        If X > CountEditEvents Then
+            CountEditEvents = X
+            ReDim Preserve FrmEditEvent(X)
+        End If
+        FrmEditEvent(X) = New FrmEvent(X)
+        FrmEditEvent(X).ModifyEvent(pEvent, vId, pEvent.StartTime)
+        FrmEditEvent(X).Show()
+    End Sub
     Private Sub mnuNewEvent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNewEvent.Click
         NewFrmEvent(Nothing, False)
     End Sub
-    Private Sub mnuInsertEvent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInsertEvent.Click
+    Private Sub mnuInsertEvent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInsertEvent.Click, mnuInsertEventPeriod.Click
         ' The period flag is True only when the sender is the period menu item. The compare is
         ' late-bound on Name.
         NewFrmEvent(gCopyEvent, sender.Name = mnuInsertEventPeriod.Name)

@@ -117,7 +117,7 @@ Partial Public Class FrmMain
 
 #Region "Menu - Jazyk"
 
-    Private Sub mnuCZ_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDE.Click, mnuEN.Click, mnuES.Click, mnuFR.Click, mnuIT.Click, mnuCZ.Click, mnuSK.Click
+    Private Sub mnuCZ_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuDE.Click, mnuEN.Click, mnuES.Click, mnuFR.Click, mnuIT.Click, mnuCZ.Click, mnuSK.Click, mnuRU.Click
         ' The Tag of each language menu item is passed as the language to switch to.
         Translation.SetTranslation(sender.Tag, True)
     End Sub
@@ -185,7 +185,7 @@ Partial Public Class FrmMain
 
 #Region "Menu - Překlad"
 
-    Private Sub mnuTranslation_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuTranslation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuTranslation.Click
         If MsgBox("I am looking for native speakers translating from English who would be willing to translate the Day Organizer application for free. If you are interested, please, contact me at " & Translation.gTranslation & ".", vbInformation + vbYesNo + vbDefaultButton2, Translation.gInformation) = vbYes Then
             Try
                 Process.Start(Translation.gTranslation)
@@ -308,7 +308,7 @@ Partial Public Class FrmMain
 
 #Region "Nastroje - Najít"
 
-    Private Sub mnuFind_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFind.Click
+    Private Sub mnuFind_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFind.Click, tbrFind.ButtonClick
         Try
             If IsActiveCalendar(True, True) Then
                 ' A find window that is already visible is restored and brought to the front
@@ -332,7 +332,7 @@ Partial Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub mnuCallFindEventDefinition(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub mnuCallFindEventDefinition(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles tbrFind.DropDownItemClicked
         ' Items without a Tag are not definitions and are ignored. The timer runs the search after
         ' the menu has closed.
         If Not IsNothing(e.ClickedItem.Tag) Then
@@ -393,7 +393,7 @@ Partial Public Class FrmMain
         End If
     End Sub
 
-    Private Sub TrayBar_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub TrayBar_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TrayBar.MouseDown
         ' Only a left-button press with a click count other than zero toggles the window. Other
         ' buttons are left to the tray menu.
         If Not IsStartEndTrial(True) AndAlso e.Button = Windows.Forms.MouseButtons.Left AndAlso e.Clicks <> 0 Then mnuShowHideApp_Click(Me, New System.EventArgs)
@@ -452,7 +452,7 @@ Partial Public Class FrmMain
 
 #Region "Kalendář"
 
-    Private Sub CalendarControl_KeyDownEvent(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_KeyDownEvent)
+    Private Sub CalendarControl_KeyDownEvent(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_KeyDownEvent) Handles CalendarControl.KeyDownEvent
         Try
             If e.keyCode = Keys.Delete Then
                 If CalendarControl.ActiveView.GetSelectedEvents.Count > 0 Then
@@ -469,7 +469,7 @@ Partial Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub CalendarControl_DblClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CalendarControl_DblClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CalendarControl.DblClick
         Try
             Dim DoHitTest As CalendarHitTestInfo = CalendarControl.ActiveView.HitTest()
             With DoHitTest

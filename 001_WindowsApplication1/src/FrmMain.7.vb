@@ -93,7 +93,7 @@ Partial Public Class FrmMain
 		End With
 	End Sub
 
-	Private Sub CalendarControl_MouseUpEvent(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_MouseUpEvent)
+	Private Sub CalendarControl_MouseUpEvent(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_MouseUpEvent) Handles CalendarControl.MouseUpEvent
 
 		Dim pItem As ToolStripItem
 		Dim pValidOption As Boolean
@@ -165,7 +165,7 @@ Partial Public Class FrmMain
 	End Sub
 
 	Private Sub CalendarControl_BeforeEditOperation(ByVal sender As System.Object, _
-			ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_BeforeEditOperationEvent)
+			ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_BeforeEditOperationEvent) Handles CalendarControl.BeforeEditOperation
 		Try
 
 			' A move and either resize edge all count as dragging. An F2 subject edit is cancelled
@@ -188,7 +188,7 @@ Partial Public Class FrmMain
 		End Try
 	End Sub
 
-	Private Sub CalendarControl_MouseDownEvent(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_MouseDownEvent)
+	Private Sub CalendarControl_MouseDownEvent(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_MouseDownEvent) Handles CalendarControl.MouseDownEvent
 
 		Dim pHit As CalendarHitTestInfo
 		Dim pPoint As Point
@@ -305,7 +305,7 @@ Partial Public Class FrmMain
 		End Try
 	End Sub
 
-	Private Sub CalendarControl_EventChangedEx(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_EventChangedExEvent)
+	Private Sub CalendarControl_EventChangedEx(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_EventChangedExEvent) Handles CalendarControl.EventChangedEx
 
 		Dim pEvent As CalendarEvent
 		Dim pEventID As Integer
@@ -398,7 +398,7 @@ Partial Public Class FrmMain
 		End Try
 	End Sub
 
-	Private Sub CalendarControl_OnReminders(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_OnRemindersEvent)
+	Private Sub CalendarControl_OnReminders(ByVal sender As System.Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_OnRemindersEvent) Handles CalendarControl.OnReminders
 
 		Try
 			' Only fired or dismissed reminders refresh the list.

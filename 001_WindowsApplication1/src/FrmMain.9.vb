@@ -315,7 +315,7 @@ End1:
 
 #Region "Control Common"
 
-    Private Sub CalendarControl_EventAddedEx(ByVal sender As Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_EventAddedExEvent)
+    Private Sub CalendarControl_EventAddedEx(ByVal sender As Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_EventAddedExEvent) Handles CalendarControl.EventAddedEx
         Dim j As Integer
         Try
             ' Records the time of the change as an OA date.
@@ -342,7 +342,7 @@ End1:
         End Try
     End Sub
 
-    Private Sub CalendarControl_EventDeletedEx(ByVal sender As Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_EventDeletedExEvent)
+    Private Sub CalendarControl_EventDeletedEx(ByVal sender As Object, ByVal e As AxXtremeCalendarControl._DCalendarControlEvents_EventDeletedExEvent) Handles CalendarControl.EventDeletedEx
         Try
             If Not IsNothing(FrmTasks) AndAlso FrmTasks.Visible AndAlso e.pEvent.Reminder Then
                 ' A single event can be removed directly. A series needs a full rebuild

@@ -353,6 +353,46 @@ Partial Module [Global]
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Lists the calendars, the built-in one first and then those registered in Addition by file
+    ''' name, as names without ".MDB". Mode 1 fills the calendar selector combo and
+    ''' gTabPathCalendars (row 0 file, 1 path) and selects the current calendar. Mode 2 fills a
+    ''' checked list and pTab (row 0 file, 1 path, 2 checked); the current calendar and those
+    ''' checked in the pTab passed in are checked. False when the current calendar is not listed.
+    ''' </summary>
+    Public Function LoadAddition(ByVal pObjectBox As Object, ByVal pMode As Integer, ByRef pTab(,) As Object) As Boolean
+        Dim lReader As System.Data.Odbc.OdbcDataReader = Nothing
+        Dim lCalendars As New List(Of String()) From {New String() {gMainCalendar & ".MDB", GetCalendarPath()}}
+        Dim lOldTab(,) As Object = pTab
+        SelectODBC("SELECT File, Path FROM Addition ORDER BY File", gMDBconfig, lReader, False)
+        While lReader.Read
+            lCalendars.Add(New String() {lReader.Item("FILE"), lReader.Item("PATH")})
+        End While
+        lReader.Close()
+        pObjectBox.Items.Clear()
+        If pMode = 1 Then ReDim gTabPathCalendars(1, lCalendars.Count - 1) Else ReDim pTab(2, lCalendars.Count - 1)
+        For i As Integer = 0 To lCalendars.Count - 1
+            Dim lCurrent As Boolean = lCalendars(i)(0) = DecodeFile(Nothing) AndAlso lCalendars(i)(1) = DecodePath(Nothing)
+            If lCurrent Then LoadAddition = True
+            If pMode = 1 Then
+                gTabPathCalendars(0, i) = lCalendars(i)(0)
+                gTabPathCalendars(1, i) = lCalendars(i)(1)
+                pObjectBox.Items.Add(lCalendars(i)(0).Replace(".MDB", ""))
+                If lCurrent Then pObjectBox.SelectedIndex = i
+            Else
+                pTab(0, i) = lCalendars(i)(0)
+                pTab(1, i) = lCalendars(i)(1)
+                pTab(2, i) = lCurrent
+                If Not IsNothing(lOldTab) Then
+                    For j As Integer = 0 To UBound(lOldTab, 2)
+                        If lOldTab(0, j) = pTab(0, i) AndAlso lOldTab(1, j) = pTab(1, i) AndAlso lOldTab(2, j) Then pTab(2, i) = True
+                    Next
+                End If
+                pObjectBox.Items.Add(lCalendars(i)(0).Replace(".MDB", ""), pTab(2, i))
+            End If
+        Next
+    End Function
+
     Public Function GetAppVersion(ByVal pApplication As String) As String
         ' The text after the last space is taken, so "X 3.2.15" gives "3.2.15". Without a space
         ' the whole string is returned.

@@ -152,6 +152,32 @@ Partial Module [Global]
         End If
     End Sub
 
+    ''' <summary>
+    ''' These set pChanged when a control differs from the value its form stored in its Tag: the
+    ''' text, the check state, the ImageComboBox value, the date as an OA date, or a radio button
+    ''' as 1/0. They never set it back to False.
+    ''' </summary>
+    Public Sub ControlChangedItem(ByVal pControl As Control, ByRef pChanged As Boolean)
+        ' Compared exactly, so a change of case alone also counts.
+        If Not pControl.Text.Equals(pControl.Tag) Then pChanged = True
+    End Sub
+
+    Public Sub ControlChangedChbItem(ByVal pControl As CheckBox, ByRef pChanged As Boolean)
+        If pControl.CheckState <> pControl.Tag Then pChanged = True
+    End Sub
+
+    Public Sub ControlChangedComboItem(ByVal pControl As FormLibrary.ImageComboBox, ByRef pChanged As Boolean)
+        If pControl.MySelectedIndex <> pControl.Tag Then pChanged = True
+    End Sub
+
+    Public Sub ControlChangedDateItem(ByVal pControl As DateTimePicker, ByRef pChanged As Boolean)
+        If pControl.Value.ToOADate <> pControl.Tag Then pChanged = True
+    End Sub
+
+    Public Sub ControlChangedRbtItem(ByVal pControl As RadioButton, ByRef pChanged As Boolean)
+        If IIf(pControl.Checked, 1, 0) <> pControl.Tag Then pChanged = True
+    End Sub
+
     Public Function GetNumItem(ByVal pItem As String, Optional ByVal pDecimalPoint As String = ".", Optional ByVal pDecimals As Integer = 0) As Double
         ' Commas become dots because Val accepts only a dot as the decimal separator. Math.Round
         ' rounds halves to even, so "2.5" gives 2. With pDecimals 2, "3,456" gives 3.46 with the

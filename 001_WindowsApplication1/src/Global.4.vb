@@ -191,6 +191,29 @@ Partial Module [Global]
         vReaderEx.Close()
     End Sub
 
+    ''' <summary>
+    ''' Appends to pTab the starts of the pattern's occurrences whose reminders are past: the Value
+    ''' of each occrmd_start[i] item in the pattern's custom properties (see cBlockAllItems).
+    ''' </summary>
+    Public Sub GetTabRemindersPast(ByVal pPatternID As Integer, ByRef pTab As DateTime())
+        Dim vCommand As New OdbcCommand("SELECT CustomPropertiesXMLData FROM recurrencepattern WHERE RecurrencePatternID=?", gMDB2)
+        vCommand.Parameters.AddWithValue("RecurrencePatternID", pPatternID)
+        Dim vXml As Object = vCommand.ExecuteScalar()
+        If IsNothing(vXml) OrElse IsDBNull(vXml) Then Exit Sub
+        Dim vPoz As Integer = InStr(vXml, cNameItemStart)
+        While vPoz > 0
+            ' The value starts after Value=" and ends at the next quote.
+            vPoz = InStr(vPoz, vXml, cNameValue) + Len(cNameValue) + 1
+            If IsNothing(pTab) Then
+                ReDim pTab(0)
+            Else
+                ReDim Preserve pTab(UBound(pTab) + 1)
+            End If
+            pTab(UBound(pTab)) = CDate(Mid(vXml, vPoz, InStr(vPoz, vXml, """") - vPoz))
+            vPoz = InStr(vPoz, vXml, cNameItemStart)
+        End While
+    End Sub
+
     Public Function GetStartRecurrence(ByVal pEvent As CalendarEvent, ByVal pStart As DateTime) As DateTime
         Dim vSign As Integer = 1
         Dim vIndex As Integer

@@ -344,6 +344,7 @@ Partial Module [Global]
         Catch ex As Exception : AlertError(ex, Nothing)
         Finally
             xProgBar.Visible = False
+            EventEndProcess()
         End Try
     End Sub
 

@@ -22,6 +22,27 @@ Partial Friend Module [Global]
         Dim sLabel As Integer
     End Structure
 
+    ''' <summary>
+    ''' Record pRecord (from 1) of a file of 100-byte TextStructure records, without its padding.
+    ''' </summary>
+    Public Function LoadText(ByVal pFile As String, ByVal pRecord As Integer) As String
+        Dim lRow As TextStructure
+        Dim lFileNumber As Integer = FreeFile()
+        FileOpen(lFileNumber, pFile, OpenMode.Random, OpenAccess.Read, OpenShare.LockWrite, Len(lRow))
+        FileGet(lFileNumber, lRow, pRecord)
+        FileClose(lFileNumber)
+        Return lRow.sText.TrimEnd()
+    End Function
+
+    Public Sub SaveText(ByVal pFile As String, ByVal pRecord As Integer, ByVal pText As String)
+        Dim lRow As TextStructure
+        lRow.sText = pText
+        Dim lFileNumber As Integer = FreeFile()
+        FileOpen(lFileNumber, pFile, OpenMode.Random, OpenAccess.Write, OpenShare.LockReadWrite, Len(lRow))
+        FilePut(lFileNumber, lRow, pRecord)
+        FileClose(lFileNumber)
+    End Sub
+
 #End Region
 
     Private Structure ConfigStructure
@@ -42,6 +63,13 @@ Partial Friend Module [Global]
         <VBFixedString(100)> Dim sPath As String
         <VBFixedString(44)> Dim sFile As String
     End Structure
+
+    ''' <summary>
+    ''' The forms that create a LoadObjects, passed as its Byte correction.
+    ''' </summary>
+    Public Enum FormsType As Byte
+        FrmLocationsList
+    End Enum
 
     ''' <summary>
     ''' Searches from pPozDisplayed for a row whose third column matches. A match at that position

@@ -334,6 +334,19 @@ Partial Module [Global]
         End If
         UpdateFormsObjects(True, "L")
     End Sub
+    Public Sub SaveLocation(ByVal pLocation As String)
+        '**************************************************************
+        'add the location of a saved event to table Location when it is new
+        '**************************************************************
+        If pLocation = "" Then Exit Sub
+        Dim lCommand As New OdbcCommand("SELECT count(*) FROM Location WHERE Name=?", gMDBconfig)
+        lCommand.Parameters.AddWithValue("Name", pLocation)
+        If lCommand.ExecuteScalar() = 0 Then
+            lCommand.CommandText = "INSERT INTO Location (Name) VALUES (?)"
+            lCommand.ExecuteNonQuery()
+            UpdateFormsObjects(True, "L")
+        End If
+    End Sub
     Private Sub ControlLocationIndex()
         '**************************************************************
         '//control binary file IDEXLOCATION.CTV

@@ -141,8 +141,53 @@ public class Import : ExpImp
 		return xml;
 	}
 
+	// The reverse of Export: the rows of each section replace the rows of its table in the target
+	// calendar file, each text converted back to the type of its target column.
 	public void ImportXML(string sourcePath, string sourceFile, string targetPathFile)
 	{
+		XmlDocument xDoc = new XmlDocument();
+		xDoc.XmlResolver = null;
+		xDoc.Load(sourcePath + sourceFile);
+
+		OdbcConnection cn = null;
+		OpenODBC(cConnectionMDB + targetPathFile, ref cn);
+		Body(xDoc, cn, cTabAttribute2Color, cXmlAttribute2Color);
+		Body(xDoc, cn, cTabEvent, cXmlEvent);
+		Body(xDoc, cn, cTabRecurrencePattern, cXmlRecurrencePattern);
+		cn.Close();
+	}
+
+	private void Body(XmlDocument xDoc, OdbcConnection cn, string table, string body)
+	{
+		OdbcDataReader reader = null;
+		SelectODBC("SELECT * FROM " + table + " WHERE 1=0", cn, ref reader, false);
+		var types = new System.Collections.Generic.Dictionary<string, Type>(StringComparer.OrdinalIgnoreCase);
+		for (int i = 0; i < reader.FieldCount; i++)
+		{
+			types[reader.GetName(i)] = reader.GetFieldType(i);
+		}
+		reader.Close();
+
+		CommandODBC("DELETE FROM " + table, cn, false, false);
+		foreach (XmlElement eRow in xDoc.SelectNodes("/calendar/" + body + "/row"))
+		{
+			if (!eRow.HasChildNodes)
+			{
+				continue;
+			}
+			OdbcCommand sqlcom = new OdbcCommand();
+			sqlcom.Connection = cn;
+			string names = "", marks = "";
+			foreach (XmlElement eNode in eRow.ChildNodes)
+			{
+				names += (names.Length > 0 ? ", [" : "[") + eNode.Name + "]";
+				marks += (marks.Length > 0 ? ", ?" : "?");
+				Type type = types[eNode.Name];
+				sqlcom.Parameters.AddWithValue(eNode.Name, eNode.InnerText.Length == 0 && type != typeof(string) ? (object)DBNull.Value : Convert.ChangeType(eNode.InnerText, type));
+			}
+			sqlcom.CommandText = "INSERT INTO " + table + " (" + names + ") VALUES (" + marks + ")";
+			sqlcom.ExecuteNonQuery();
+		}
 	}
 }
 

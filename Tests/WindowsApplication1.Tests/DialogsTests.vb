@@ -1,0 +1,297 @@
+Imports System.IO
+Imports System.Reflection
+Imports Microsoft.Win32
+Imports XtremeCalendarControl
+
+''' <summary>
+''' The dialogs of the main window's jobs, each driven through its own buttons in a main window
+''' started on a new user folder. The modal windows the code opens on the way are answered by a
+''' timer (Answer); any other message box is closed and its text kept in Messages.
+''' </summary>
+<Collection("Program globals")>
+Public Class DialogsTests
+    Implements IDisposable
+
+    Private ReadOnly OldUserPath As String = gUserPath
+    Private ReadOnly TempFolder As String = Path.Combine(Path.GetTempPath(), "dialogs-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+    Private ReadOnly UserKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\" & cRegisterName)
+    Private ReadOnly OldUserValues As New Dictionary(Of String, Object)
+    Private ReadOnly Answers As New Dictionary(Of String, Action(Of Object))
+    Private ReadOnly Messages As New List(Of String)
+    Private WithEvents AnswerTimer As New Timer With {.Interval = 100}
+    Private Main As FrmMain
+    Private FreeWinShown As Boolean
+
+    Public Sub New()
+        ' The program keeps its current calendar and other user values in the registry; they are
+        ' put back in Dispose, and the start finds none of them.
+        For Each Name As String In UserKey.GetValueNames()
+            OldUserValues(Name) = UserKey.GetValue(Name)
+            UserKey.DeleteValue(Name)
+        Next
+        Directory.CreateDirectory(TempFolder)
+        gUserPath = TempFolder
+        AnswerTimer.Start()
+        ' The first start shows the about window (VALUES2 record 18 is not set yet).
+        Answer("FrmFreeWin", Sub(f) FreeWinShown = True : f.Close())
+        Main = New FrmMain
+        Main.Show()
+        Messages.Clear()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        AnswerTimer.Stop()
+        For Each Frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+            Frm.Dispose()
+        Next
+        gUserPath = OldUserPath
+        For Each Name As String In UserKey.GetValueNames()
+            UserKey.DeleteValue(Name)
+        Next
+        For Each Value In OldUserValues
+            UserKey.SetValue(Value.Key, Value.Value)
+        Next
+        Directory.Delete(TempFolder, True)
+    End Sub
+
+    ''' <summary>
+    ''' pAnswer handles the next window named pName ("MessageBox" for a message box) once it shows.
+    ''' </summary>
+    Private Sub Answer(ByVal pName As String, ByVal pAnswer As Action(Of Object))
+        Answers(pName) = pAnswer
+    End Sub
+
+    Private Sub AnswerTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles AnswerTimer.Tick
+        For Each Frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+            Dim Name As String = IIf(TypeName(Frm) = "MessageBoxForm", "MessageBox", Frm.Name)
+            If Frm.Visible AndAlso Answers.ContainsKey(Name) Then
+                Dim Handler As Action(Of Object) = Answers(Name)
+                Answers.Remove(Name)
+                Handler(Frm)
+            ElseIf Frm.Visible AndAlso Name = "MessageBox" Then
+                Dim Text As FieldInfo = Frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Messages.Add(If(IsNothing(Text), Frm.Text, Text.GetValue(Frm)))
+                Frm.Close()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Clicks the message box button with the given text.
+    ''' </summary>
+    Private Shared Sub ClickButton(ByVal pBox As Object, ByVal pText As String)
+        For Each Ctl As Control In pBox.Controls
+            If Ctl.Text.Replace("&", "") = pText Then CType(Ctl, Button).PerformClick()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub NewCalendarIsRegisteredAndActiveAndSelectSwitchesBack()
+        Dim Folder As String = TempFolder & "Other"
+        Directory.CreateDirectory(Folder)
+        Answer("FrmCalendarNew", Sub(f)
+                                     f.TxtName.Text = "PRACE"
+                                     f.TxtCesta.Text = Folder
+                                     f.CmdOK.PerformClick()
+                                 End Sub)
+        Using Frm As New FrmCalendarSelect
+            Frm.Show()
+            Frm.CmdNew.PerformClick()
+            Assert.Equal(DialogResult.OK, Frm.DialogResult)
+        End Using
+        ' The folder got its separator; the new file exists and is the current calendar.
+        Assert.True(File.Exists(Path.Combine(Folder, "PRACE.MDB")))
+        Assert.Equal("PRACE.MDB", DecodeFile(Nothing))
+        Assert.Equal(Folder & "\", DecodePath(Nothing))
+        Assert.Contains("PRACE", Main.CmbActualCalendar.Items.Cast(Of Object).Select(Function(i) CStr(i)))
+
+        Using Frm As New FrmCalendarSelect
+            Frm.Show()
+            ' The built-in calendar is listed first, the current one in bold and kept.
+            Assert.Equal({gMainCalendar, "PRACE"}, Frm.TabCalendars.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+            Frm.TabCalendars.Items(1).Selected = True
+            Assert.False(Frm.CmdDelete.Enabled)
+            Frm.TabCalendars.Items(0).Selected = True
+            Frm.CmdSelect.PerformClick()
+        End Using
+        Assert.Equal(gMainCalendar & ".MDB", DecodeFile(Nothing))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub BackupCopiesTheCalendarIntoTheChosenFolder()
+        Dim Folder As String = TempFolder & "Backup"
+        Directory.CreateDirectory(Folder)
+        Dim BackupName As String = Nothing
+        Answer("FrmCalendarNew", Sub(f)
+                                     BackupName = f.TxtName.Text
+                                     f.TxtCesta.Text = Folder
+                                     f.CmdOK.PerformClick()
+                                 End Sub)
+        Answer("MessageBox", Sub(f) ClickButton(f, "OK"))
+        Main.mnuBackupCalendar.PerformClick()
+        ' The name is the calendar's file; the folder is stored for the next backup.
+        Assert.Equal(DecodeFile(Nothing), BackupName)
+        Assert.True(File.Exists(Path.Combine(Folder, BackupName)))
+        Assert.Equal(Folder & "\", UserKey.GetValue("98"))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub DeletingAnOccurrenceKeepsTheSeriesAndTheSeriesAnswerDeletesAll()
+        Dim Day As Date = Now.Date.AddDays(1)
+        Dim Master As CalendarEvent = Main.CalendarControl.DataProvider.CreateEvent()
+        Master.Subject = "Porada"
+        Master.StartTime = Day.AddHours(9)
+        Master.EndTime = Day.AddHours(10)
+        Dim Pattern As CalendarRecurrencePattern = Master.CreateRecurrence()
+        Pattern.StartDate = Day
+        Pattern.StartTime = Master.StartTime
+        Pattern.DurationMinutes = 60
+        Pattern.EndAfterOccurrences = 3
+        Master.UpdateRecurrence(Pattern)
+        Main.CalendarControl.DataProvider.AddEvent(Master)
+
+        ' The question, then this occurrence (the default choice).
+        Dim Question As String = Nothing
+        Answer("MessageBox", Sub(f) ClickButton(f, "Yes"))
+        Answer("FrmRecurringItem", Sub(f)
+                                       Question = f.LblText.Text
+                                       f.CmdOK.PerformClick()
+                                   End Sub)
+        Main.ContextEvent = Main.CalendarControl.DataProvider.RetrieveDayEvents(Day.AddDays(1))(0)
+        Main.mnuDeleteEvent_Click(Main, EventArgs.Empty)
+        Assert.Contains("Porada", Question)
+        Assert.Empty(Main.CalendarControl.DataProvider.RetrieveDayEvents(Day.AddDays(1)))
+        Assert.Single(Main.CalendarControl.DataProvider.RetrieveDayEvents(Day.AddDays(2)))
+
+        ' Cancel deletes nothing, the series answer deletes every occurrence.
+        Answer("MessageBox", Sub(f) ClickButton(f, "Yes"))
+        Answer("FrmRecurringItem", Sub(f) f.CmdCancel.PerformClick())
+        Main.ContextEvent = Main.CalendarControl.DataProvider.RetrieveDayEvents(Day)(0)
+        Main.mnuDeleteEvent_Click(Main, EventArgs.Empty)
+        Assert.Single(Main.CalendarControl.DataProvider.RetrieveDayEvents(Day))
+        Answer("MessageBox", Sub(f) ClickButton(f, "Yes"))
+        Answer("FrmRecurringItem", Sub(f)
+                                       f.RbtSeries.Checked = True
+                                       f.CmdOK.PerformClick()
+                                   End Sub)
+        Main.ContextEvent = Main.CalendarControl.DataProvider.RetrieveDayEvents(Day)(0)
+        Main.mnuDeleteEvent_Click(Main, EventArgs.Empty)
+        Assert.Empty(Main.CalendarControl.DataProvider.RetrieveDayEvents(Day))
+        Assert.Empty(Main.CalendarControl.DataProvider.RetrieveDayEvents(Day.AddDays(2)))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub RenamedTypeIsWhatTheEventWindowOffers()
+        Answer("FrmName", Sub(f)
+                              f.TxtName.Text = "Volný čas"
+                              f.CmdOK.PerformClick()
+                          End Sub)
+        Using Frm As New FrmEventType
+            Frm.Show()
+            Frm.CmdRename.PerformClick()
+            Assert.Equal("Volný čas", Frm.TabTypes.Items(0).Text)
+        End Using
+        ' The type combo of a new event is filled from Type2 of the current language.
+        Main.mnuNewEvent.PerformClick()
+        Assert.Equal("Volný čas", Main.FrmNewEvent(0).MyComboType.Items(0).Text)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub EventDefaultsAreThoseOfANewEvent()
+        Dim Minutes As Integer
+        Using Frm As New FrmEventSetting
+            Frm.Show()
+            Frm.CmbTimePeriod.SelectedIndex = 1
+            Frm.TxtDuration.Text = "45"
+            Frm.ChbReminder.Checked = True
+            Frm.CmbReminderPeriod.SelectedIndex = 2
+            Frm.MyComboType.MySelectedIndex = 2
+            Frm.MyComboAttribute.MySelectedIndex = 3
+            Frm.ChbCopyToCalendars.Checked = True
+            Frm.CmdOK.PerformClick()
+        End Using
+        Dim Periods(,) As Object = Nothing
+        LoadReminder(New ComboBox, Periods, True)
+        Minutes = Periods(0, 2)
+
+        Main.mnuNewEvent.PerformClick()
+        With Main.FrmNewEvent(0)
+            Assert.True(.ChbReminder.Checked)
+            Assert.Equal(Minutes, .EditingEvent.ReminderMinutesBeforeStart)
+            Assert.Equal(2, .MyComboType.MySelectedIndex)
+            Assert.Equal(3, .MyComboAttribute.MySelectedIndex)
+            Assert.True(.CmdCopyToCalendars.Visible)
+            Assert.Equal(45.0, (CDate(.CmbEndTime.Text) - CDate(.CmbStartTime.Text)).TotalMinutes)
+        End With
+        ' The time step is the main window's time scale as well.
+        Assert.True(Main.mnu15min.Checked)
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub NewReminderPeriodReachesTheEventWindow()
+        Main.mnuNewEvent.PerformClick()
+        Dim Ev As FrmEvent = Main.FrmNewEvent(0)
+        Ev.ChbReminder.Checked = True
+        Dim Saved As Boolean
+        Answer("FrmRemindersList", Sub(f)
+                                       Saved = f.CmdOK.Enabled
+                                       f.TxtName.Text = "45 minut"
+                                       f.TxtMinutes.Text = "45"
+                                       f.CmdNew.PerformClick()
+                                       f.CmdOK.PerformClick()
+                                   End Sub)
+        Ev.CmdReminders.PerformClick()
+        ' OK was offered only after the change; the event window reloaded its list.
+        Assert.False(Saved)
+        Assert.Contains("45 minut", Ev.CmbReminderPeriod.Items.Cast(Of Object).Select(Function(i) CStr(i)))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub StartOptionsAreReadAtTheNextStart()
+        ' A second calendar, registered as the start calendar.
+        Dim Folder As String = TempFolder & "Other"
+        Directory.CreateDirectory(Folder)
+        File.Copy(DecodePath(Nothing) & DecodeFile(Nothing), Path.Combine(Folder, "PRACE.MDB"))
+        SaveAddition(7, Folder & "\", "PRACE.MDB")
+        Using Frm As New FrmStart
+            Frm.Show()
+            Frm.ChbTrayBar.Checked = True
+            Frm.CmbCalendar.SelectedIndex = 1
+            Frm.CmdOK.PerformClick()
+        End Using
+        Assert.Equal("1", UserKey.GetValue("61"))
+        Assert.True(Main.TrayBar.Visible)
+
+        Main.Dispose()
+        Main = New FrmMain
+        Main.Show()
+        Assert.Equal("PRACE.MDB", DecodeFile(Nothing))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub AboutWindowMarksRecord18()
+        ' Shown by the first start, which sets record 18; the daily check then shows it no more,
+        ' the About menu still does.
+        Assert.True(FreeWinShown)
+        Assert.True(CBool(Load2Config(18, False, "VALUES2.CFG")))
+        FreeWinShown = False
+        Main.FreeWin(False, True)
+        Assert.False(FreeWinShown)
+        Dim Title As String = Nothing
+        Answer("FrmFreeWin", Sub(f)
+                                 Title = f.LblApplication.Text
+                                 f.Close()
+                             End Sub)
+        Main.mnuAbout.PerformClick()
+        Assert.Equal(CStr(Main.Tag), Title)
+        Assert.Empty(Messages)
+    End Sub
+
+End Class
