@@ -20,7 +20,7 @@ runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 status=0
 for dll in Tests/WindowsApplication1.Tests/bin/Release/WindowsApplication1.Tests.dll 003_ClassLibrary/Tests/bin/Release/ClassLibrary.Tests.dll; do
   out="$(dirname "$dll")/results.xml"
-  (cd "$(dirname "$dll")" && MONO_IOMAP=all xvfb-run -a mono "$runner" "$(basename "$dll")" -noshadow -xml results.xml) || status=1
+  (cd "$(dirname "$dll")" && HOME="$(mktemp -d)" MONO_IOMAP=all xvfb-run -a timeout 1500 mono "$runner" "$(basename "$dll")" -noshadow -xml results.xml) || status=1
   total=$(grep -o 'total="[0-9]*"' "$out" | head -1 | tr -dc 0-9)
   if [ "${total:-0}" -eq 0 ]; then echo "no test ran in $dll"; status=1; fi
 done

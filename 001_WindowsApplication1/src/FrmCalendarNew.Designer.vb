@@ -38,14 +38,16 @@ Partial Class FrmCalendarNew
         Me.CmdBrowse.TabIndex = 4
         Me.CmdBrowse.Text = "..."
         '
-        'CmdOK, CmdCancel (FrmName) follow the folder
-        '
-        Me.CmdOK.TabIndex = 5
-        Me.CmdCancel.TabIndex = 6
-        '
         'FrmCalendarNew
         '
         Me.ClientSize = New System.Drawing.Size(494, 127)
+        '
+        'CmdOK, CmdCancel (FrmName) below the folder
+        '
+        Me.CmdOK.Location = New System.Drawing.Point(143, 88)
+        Me.CmdOK.TabIndex = 5
+        Me.CmdCancel.Location = New System.Drawing.Point(255, 88)
+        Me.CmdCancel.TabIndex = 6
         Me.Controls.Add(Me.CmdBrowse)
         Me.Controls.Add(Me.TxtCesta)
         Me.Controls.Add(Me.LblCesta)

@@ -86,13 +86,11 @@ Partial Class FrmEventSetting
         '
         'ChbReminder
         '
-        Me.ChbReminder.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.ChbReminder.Location = New System.Drawing.Point(8, 80)
+        Me.ChbReminder.Location = New System.Drawing.Point(92, 80)
         Me.ChbReminder.Name = "ChbReminder"
-        Me.ChbReminder.Size = New System.Drawing.Size(188, 24)
+        Me.ChbReminder.Size = New System.Drawing.Size(108, 24)
         Me.ChbReminder.TabIndex = 5
         Me.ChbReminder.Text = "Připom&enutí"
-        Me.ChbReminder.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
         'CmbReminderPeriod
         '

@@ -11,6 +11,7 @@ Public Class FrmFreeWin
             Text = TranslateText(41, "&O aplikaci ...", Nothing).Replace("&", "").Replace("...", "").Trim
             LblApplication.Text = FrmMain.Instance.Tag
             LblUser.Text = TranslateText(732, "Uživatel", Nothing) & Colon() & " " & RegisterUserValue(60, Nothing, False, False)
+            LblUser.Visible = RegisterUserValue(60, Nothing, False, False) <> ""
             LnkApplication.Text = gApplicationLink
             LnkApplication.Tag = gDomain
             LnkDonation.Text = TranslateText(733, "Podpořit vývoj aplikace", Nothing)

@@ -59,6 +59,8 @@ Partial Class FrmMain
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
             If disposing AndAlso components IsNot Nothing Then
+                ' Under Mono a tray icon that is still shown when disposed hangs or breaks the exit.
+                TrayBar.Visible = False
                 components.Dispose()
             End If
         Finally
@@ -422,6 +424,7 @@ Partial Class FrmMain
         Me.StatusBar.Name = "StatusBar"
         Me.StatusBar.Tag = 9
         Me.StatusBarRemindersActual.Name = "StatusBarRemindersActual"
+        Me.StatusBarRemindersActual.Tag = 0
         Me.StatusBarFullPath.Name = "StatusBarFullPath"
         Me.StatusBarFullPath.Spring = True
         Me.StatusBarFullPath.TextAlign = System.Drawing.ContentAlignment.MiddleRight

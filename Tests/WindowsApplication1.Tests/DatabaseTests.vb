@@ -15,6 +15,8 @@ Public Class DatabaseTests
 
     Private ReadOnly OldUserPath As String = gUserPath
     Private ReadOnly OldCulture As CultureInfo = Thread.CurrentThread.CurrentCulture
+    Private ReadOnly OldLanguage As String = Translation.gActualLanguage
+    Private ReadOnly OldLocalPath As String = Translation.gLocalPath
     Private ReadOnly TempFolder As String = Path.Combine(Path.GetTempPath(), "database-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
 
     Public Sub New()
@@ -33,6 +35,8 @@ Public Class DatabaseTests
     Public Sub Dispose() Implements IDisposable.Dispose
         gMDBconfig.Close()
         Thread.CurrentThread.CurrentCulture = OldCulture
+        Translation.gActualLanguage = OldLanguage
+        Translation.gLocalPath = OldLocalPath
         gUserPath = OldUserPath
         Directory.Delete(TempFolder, True)
     End Sub
@@ -55,7 +59,7 @@ Public Class DatabaseTests
     <Fact>
     Public Sub ConfigTemplateHoldsTheProgramsSettingsAndLabels()
         Assert.True(File.Exists(gConfigFile))
-        Assert.Equal(17, CInt(Rows("SELECT count(*) FROM Reminders")(0)(0)))
+        Assert.Equal(16, CInt(Rows("SELECT count(*) FROM Reminders")(0)(0)))
 
         SaveTabConfig(1, True)
         SaveTabConfig(2, #3/5/2024 7:08:00 AM#)

@@ -33,7 +33,10 @@ Public Class DialogsTests
         gUserPath = TempFolder
         AnswerTimer.Start()
         ' The first start shows the about window (VALUES2 record 18 is not set yet).
-        Answer("FrmFreeWin", Sub(f) FreeWinShown = True : f.Close())
+        Answer("FrmFreeWin", Sub(f)
+                                 FreeWinShown = True
+                                 f.Close()
+                             End Sub)
         Main = New FrmMain
         Main.Show()
         Messages.Clear()

@@ -1,15 +1,34 @@
 Imports System.Data.Odbc
 Imports System.IO
 
+''' <summary>
+''' The event report: print preview of one event through FrmMain.PrintEvent, the report database it
+''' writes and the report window (FrmReport) that reads and then removes it.
+''' </summary>
+<Collection("Program globals")>
 Public Class ReportTests
+    Implements IDisposable
 
-    ' Print preview of one event: GenerateReportFile makes a new report database in gUserPath,
-    ' PrintEvent writes the event and its header into it, PrintReport opens FrmReport, whose report
-    ' reads that file, and closing the window removes the file.
+    Private ReadOnly OldUserPath As String = gUserPath
+    Private ReadOnly OldMain As FrmMain = FrmMain.Instance
+    Private ReadOnly TempFolder As String = Path.Combine(Path.GetTempPath(), "report-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+
+    Public Sub New()
+        Directory.CreateDirectory(TempFolder)
+        gUserPath = TempFolder
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        FrmMain.Instance.Dispose()
+        FrmMain.Instance = OldMain
+        gUserPath = OldUserPath
+        Directory.Delete(TempFolder, True)
+    End Sub
+
+    ' GenerateReportFile makes a new report database in gUserPath, PrintEvent writes the event and
+    ' its header into it, PrintReport opens FrmReport on it, and closing the window removes the file.
     <Fact>
     Public Sub PreviewOfAnEventReportsItsRowsAndRemovesTheFileOnClose()
-        gUserPath = Path.Combine(Path.GetTempPath(), "report-" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
-        Directory.CreateDirectory(gUserPath)
         FrmMain.Instance = New FrmMain
         gReviewCalendar = False
         ' A nested call: EventStartProcess then leaves the calendar check to its outer caller.
@@ -31,15 +50,15 @@ Public Class ReportTests
         vReader.Close()
         SelectODBC("SELECT name FROM head", gMDBreport, vReader, False)
         Assert.True(vReader.Read)
+        ' The preview window is titled with the report's name.
         Assert.EndsWith(" " & vReader("name"), vFrm.Text)
         vReader.Close()
         gMDBreport.Close()
 
-        ' The report loads the file again without error, then the window removes it on close.
+        ' The report reads the file again without error; the window removes it on close.
         vFrm.ConfigureCrystalReports()
         vFrm.Close()
         Assert.False(File.Exists(vFile))
-        Directory.Delete(gUserPath, True)
     End Sub
 
 End Class

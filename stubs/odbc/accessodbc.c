@@ -9,8 +9,8 @@
  *    SQL_ATTR_CURRENT_CATALOG with that path minus ".mdb", as Access does;
  *  - rewrites the Access forms of the given SQL outside string literals: isnull( (true is -1),
  *    @@IDENTITY, date literals 'yyyy/MM/dd[ HH:mm:ss]' (stored as 'yyyy-MM-dd HH:mm:ss.000',
- *    the form OdbcParameter dates get), the column name Default, and + between two columns
- *    (string concatenation);
+ *    the form OdbcParameter dates get), the column name Default, and + between two columns or
+ *    text literals (string concatenation);
  *  - adds Access's Format(date, 'yyyyMMdd'...) and case-insensitive InStr to SQLite;
  *  - offers the Unicode (W) entry points itself, converting UTF-16 <-> UTF-8, so Czech text
  *    does not depend on the process locale.
@@ -349,11 +349,11 @@ static char *rewrite(const char *s)
             o += sprintf(o, "last_insert_rowid()");
             prev = 'N';
             continue;
-        } else if (*s == '+' && prev == 'I') {             /* column + column: concatenation */
+        } else if (*s == '+' && (prev == 'I' || prev == 'L')) { /* text + text: concatenation */
             const char *after = s + 1;
             while (*after == ' ') after++;
             s++;
-            if (*after == '[' || (is_word((unsigned char)*after) && !isdigit((unsigned char)*after))) {
+            if (*after == '[' || *after == '\'' || (is_word((unsigned char)*after) && !isdigit((unsigned char)*after))) {
                 o += sprintf(o, "||");
                 prev = '+';
                 continue;

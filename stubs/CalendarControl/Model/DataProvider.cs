@@ -1,12 +1,15 @@
 // Stand-in for the calendar ActiveX control: its data provider over the calendar .mdb file, reached through
 // the Access ODBC driver. Events live in the Event table and recurrence patterns in RecurrencePattern, in the
 // columns the program's own SQL reads; flags are stored 1/0 (the program tests IsReminder=1, IsAllDayEvent=1),
-// dates as date parameters (the driver keeps them as 'yyyy-MM-dd HH:mm:ss.000'). The rows are read once on Open and every change is written at once.
+// dates as date parameters (the driver keeps them as 'yyyy-MM-dd HH:mm:ss.000'). The rows are read once on
+// Open and every change is written at once. The label list is one for all providers: the program fills it
+// before and after it sets a calendar file.
 using System;
 using System.Collections.Generic;
 using System.Data.Odbc;
 using System.Globalization;
 using System.Linq;
+using System.Xml;
 namespace XtremeCalendarControl
 {
     public class CalendarDataProvider
@@ -144,7 +147,7 @@ namespace XtremeCalendarControl
             return true;
         }
 
-        // Drops a pattern's exceptions (and with them its master) from memory.
+        // Drops a pattern's exceptions from memory, and its master too unless exceptionsOnly.
         void Forget(int patternId, bool exceptionsOnly)
         {
             foreach (var id in rows.Where(r => r.Value.RecurrencePattern != null && r.Value.RecurrencePattern.Id == patternId
@@ -183,9 +186,12 @@ namespace XtremeCalendarControl
         }
 
         // Events and occurrences with a reminder whose reminder time (start less the minutes) is in [from, to).
+        // Occurrences that start before their series was last saved, or that the program has put on the
+        // pattern's list of past reminders (its occrmd_start items), are left out.
         public List<CalendarEvent> RetrieveReminders(DateTime from, DateTime to)
         {
             var list = new List<CalendarEvent>();
+            var past = PastReminders();
             foreach (var ev in rows.Values)
             {
                 if (ev.Deleted || !ev.Reminder) continue;
@@ -198,11 +204,33 @@ namespace XtremeCalendarControl
                 }
                 CalendarEvent master = null;
                 foreach (DateTime s in ev.RecurrencePattern.Starts(to.AddMinutes(before)))
-                    if (s.AddMinutes(-before) >= from && !IsException(ev.RecurrencePattern, s))
+                    if (s.AddMinutes(-before) >= from && s >= ev.LastModificationTime && !IsException(ev.RecurrencePattern, s)
+                        && !past.Contains(ev.RecurrencePattern.Id + "|" + s.Date.ToOADate()))
                         list.Add(Occurrence(master = master ?? Copy(ev), s));
             }
             list.Sort((a, b) => a.StartTime.CompareTo(b.StartTime));
             return list;
+        }
+
+        // "pattern id|OA day" of each occurrence the program keeps as a past reminder in the pattern's XML.
+        HashSet<string> PastReminders()
+        {
+            var past = new HashSet<string>();
+            using (var r = new OdbcCommand("SELECT RecurrencePatternID, CustomPropertiesXMLData FROM RecurrencePattern WHERE CustomPropertiesXMLData IS NOT NULL", cn).ExecuteReader())
+                while (r.Read())
+                {
+                    var doc = new XmlDocument { XmlResolver = null };
+                    doc.LoadXml(S(r[1]));
+                    foreach (XmlElement e in doc.GetElementsByTagName("CustomProperty"))
+                    {
+                        double oa;
+                        string v = e.GetAttribute("Value");
+                        if (!e.GetAttribute("Name").Contains("occrmd_start[")) continue;
+                        DateTime d = double.TryParse(v, NumberStyles.Float, CultureInfo.InvariantCulture, out oa) ? DateTime.FromOADate(oa) : DateTime.Parse(v, CultureInfo.InvariantCulture);
+                        past.Add(I(r[0]) + "|" + d.Date.ToOADate());
+                    }
+                }
+            return past;
         }
 
         static bool Overlaps(DateTime s, DateTime e, DateTime d0, DateTime d1) { return s < d1 && (e > d0 || s >= d0); }
