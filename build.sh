@@ -6,7 +6,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 SUDO=""; [ "$(id -u)" = 0 ] || SUDO=sudo
 need=()
-for p in mono-complete xvfb xauth unixodbc unixodbc-dev libsqliteodbc libsqlite3-dev gcc make; do
+for p in mono-complete xvfb xauth unixodbc unixodbc-dev libsqliteodbc libsqlite3-dev sqlite3 gcc make; do
   dpkg -s "$p" >/dev/null 2>&1 || need+=("$p")
 done
 if [ ${#need[@]} -gt 0 ]; then
@@ -14,6 +14,7 @@ if [ ${#need[@]} -gt 0 ]; then
   DEBIAN_FRONTEND=noninteractive $SUDO apt-get install -y -qq "${need[@]}"
 fi
 $SUDO bash stubs/odbc/install.sh
+make -s -C stubs/odbc template
 dotnet build DeskCalendar.slnx -c Release -nologo -v q
 [ "${1:-}" = build ] && exit 0
 runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"

@@ -1,5 +1,3 @@
-Imports FormLibrary
-
 ''' <summary>
 ''' The find window. Its controls sit on the selected tab page; each page has its own class
 ''' (FindFilterClassTabPage1/2/3) that keeps the page's values, its saved searches (Filter, Filter2,
@@ -39,14 +37,6 @@ Public Class FrmFindFilter
             .Load()
         End With
         LoadReminder(CmbReminderPeriod, TabPeriod, True, -1, gEverything)
-    End Sub
-
-    Private Sub FrmFindFilter_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
-        If sender.Enabled Then
-            Dim HelpForm As New Form
-            HelpForm.Icon = gHelpIcon
-            Help.ShowHelp(HelpForm, gHelpFile, "event_searching_definition.htm")
-        End If
     End Sub
 
     Private Sub FrmFindFilter_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -96,8 +86,12 @@ Public Class FrmFindFilter
         End Try
     End Sub
 
+    Private Sub CmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdCancel.Click
+        Close()
+    End Sub
+
     Private Sub FrmFindFilter_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        If Tag <> "ERROR" Then SaveConfig(81, dtStartDate.Value.Date, "VALUES.CFG")
+        SaveConfig(81, dtStartDate.Value.Date, "VALUES.CFG")
         gEndDateFindFilter = dtEndDate.Value.Date
     End Sub
 
@@ -213,6 +207,9 @@ Public Class FrmFindFilter
         ' A click that only ticks an item keeps the menu open; confirm, cancel and "select all"
         ' decide through the find class.
         If TypeOf ActualTab Is FindFilterClassTabPage2 AndAlso e.CloseReason = ToolStripDropDownCloseReason.ItemClicked Then e.Cancel = Not CType(ActualTab, FindFilterClassTabPage2).CanceledContextMenu()
+        ' Mono hides the menu even so; it is shown again where it was.
+        Dim XPlace As Point = ContextMenuTypes.Location
+        If e.Cancel Then BeginInvoke(New MethodInvoker(Sub() If Not ContextMenuTypes.Visible Then ContextMenuTypes.Show(XPlace)))
     End Sub
 
     Private Sub CmdFind_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CmdFind.Click

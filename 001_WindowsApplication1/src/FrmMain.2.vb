@@ -67,6 +67,9 @@ Partial Public Class FrmMain
         Size = New Size(LoadConfig(14, Width), LoadConfig(15, Height))
         Location = New Point(LoadConfig(16, Left), LoadConfig(17, Top))
         WindowState = StartWinState
+        ' Hooked only now, so applying the stored geometry does not write it straight back.
+        AddHandler Resize, AddressOf FrmMain_Resize
+        AddHandler LocationChanged, AddressOf FrmMain_LocationChanged
         mnuToolBar.Checked = LoadConfig(12) : ToolBar.Visible = mnuToolBar.Checked
         mnuStatusBar.Checked = LoadConfig(13) : StatusBar.Visible = mnuStatusBar.Checked
 

@@ -65,7 +65,7 @@ Partial Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub FrmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub FrmMain_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             If Me.Visible Then
                 ' StartWinState 1 equals FormWindowState.Minimized. On the first resize to another
@@ -97,7 +97,7 @@ Partial Public Class FrmMain
         End Try
     End Sub
 
-    Private Sub FrmMain_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LocationChanged
+    Private Sub FrmMain_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             ' Location follows the same rule as size and is saved only in the Normal state.
             If Me.Visible AndAlso Me.WindowState = FormWindowState.Normal AndAlso _

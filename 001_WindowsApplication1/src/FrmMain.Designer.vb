@@ -53,6 +53,8 @@ Partial Class FrmMain
     Friend WithEvents mnuAnalogClock As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Clock1 As AnalogClock.Clock
     Friend WithEvents ContextMenuAnalogClock As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ImagesType As System.Windows.Forms.ImageList
+    Friend WithEvents ImagesAttribute As System.Windows.Forms.ImageList
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -74,6 +76,8 @@ Partial Class FrmMain
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
+        Me.ImagesType = New System.Windows.Forms.ImageList(Me.components)
+        Me.ImagesAttribute = New System.Windows.Forms.ImageList(Me.components)
         Me.MainMenu = New System.Windows.Forms.MenuStrip
         Me.mnuCalendar = New System.Windows.Forms.ToolStripMenuItem
         Me.mnuChangeView = New System.Windows.Forms.ToolStripMenuItem

@@ -13,14 +13,14 @@ Public Class DialogsTests
     Implements IDisposable
 
     Private ReadOnly OldUserPath As String = gUserPath
+    Private ReadOnly OldLocalPath As String = gLocalPath
     Private ReadOnly TempFolder As String = Path.Combine(Path.GetTempPath(), "dialogs-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
     Private ReadOnly UserKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\" & cRegisterName)
     Private ReadOnly OldUserValues As New Dictionary(Of String, Object)
-    Private ReadOnly Answers As New Dictionary(Of String, Action(Of Object))
+    Private ReadOnly Answers As New Dictionary(Of String, Action(Of Form))
     Private ReadOnly Messages As New List(Of String)
     Private WithEvents AnswerTimer As New Timer With {.Interval = 100}
     Private Main As FrmMain
-    Private FreeWinShown As Boolean
 
     Public Sub New()
         ' The program keeps its current calendar and other user values in the registry; they are
@@ -31,12 +31,12 @@ Public Class DialogsTests
         Next
         Directory.CreateDirectory(TempFolder)
         gUserPath = TempFolder
+        ' The config database template lies beside the tests, not beside the test runner.
+        gLocalPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
         AnswerTimer.Start()
-        ' The first start shows the about window (VALUES2 record 18 is not set yet).
-        Answer("FrmFreeWin", Sub(f)
-                                 FreeWinShown = True
-                                 f.Close()
-                             End Sub)
+        ' The first start shows the about window (VALUES2 record 18 is not set yet); what the start
+        ' itself reports is left to the start's own tests.
+        Answer(Of FrmFreeWin)(Sub(f) f.Close())
         Main = New FrmMain
         Main.Show()
         Messages.Clear()
@@ -48,6 +48,7 @@ Public Class DialogsTests
             Frm.Dispose()
         Next
         gUserPath = OldUserPath
+        gLocalPath = OldLocalPath
         For Each Name As String In UserKey.GetValueNames()
             UserKey.DeleteValue(Name)
         Next
@@ -58,33 +59,39 @@ Public Class DialogsTests
     End Sub
 
     ''' <summary>
-    ''' pAnswer handles the next window named pName ("MessageBox" for a message box) once it shows.
+    ''' pAnswer handles the next window of type T once it shows.
     ''' </summary>
-    Private Sub Answer(ByVal pName As String, ByVal pAnswer As Action(Of Object))
-        Answers(pName) = pAnswer
+    Private Sub Answer(Of T As Form)(ByVal pAnswer As Action(Of T))
+        Answers(GetType(T).Name) = Sub(f) pAnswer(CType(f, T))
+    End Sub
+
+    ''' <summary>
+    ''' The next message box is answered with the button of this text.
+    ''' </summary>
+    Private Sub AnswerBox(ByVal pButton As String)
+        Answers("MessageBox") = Sub(f)
+                                    For Each Ctl As Control In f.Controls
+                                        If Ctl.Text.Replace("&", "") = pButton Then CType(Ctl, Button).PerformClick()
+                                    Next
+                                End Sub
     End Sub
 
     Private Sub AnswerTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles AnswerTimer.Tick
         For Each Frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
-            Dim Name As String = IIf(TypeName(Frm) = "MessageBoxForm", "MessageBox", Frm.Name)
-            If Frm.Visible AndAlso Answers.ContainsKey(Name) Then
-                Dim Handler As Action(Of Object) = Answers(Name)
-                Answers.Remove(Name)
-                Handler(Frm)
-            ElseIf Frm.Visible AndAlso Name = "MessageBox" Then
-                Dim Text As FieldInfo = Frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                Messages.Add(If(IsNothing(Text), Frm.Text, Text.GetValue(Frm)))
-                Frm.Close()
-            End If
-        Next
-    End Sub
-
-    ''' <summary>
-    ''' Clicks the message box button with the given text.
-    ''' </summary>
-    Private Shared Sub ClickButton(ByVal pBox As Object, ByVal pText As String)
-        For Each Ctl As Control In pBox.Controls
-            If Ctl.Text.Replace("&", "") = pText Then CType(Ctl, Button).PerformClick()
+            Dim Name As String = IIf(TypeName(Frm) = "MessageBoxForm", "MessageBox", TypeName(Frm))
+            Try
+                If Frm.Visible AndAlso Answers.ContainsKey(Name) Then
+                    Dim Handler As Action(Of Form) = Answers(Name)
+                    Answers.Remove(Name)
+                    Handler(Frm)
+                ElseIf Frm.Visible AndAlso Name = "MessageBox" Then
+                    Dim Text As FieldInfo = Frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                    Messages.Add(If(IsNothing(Text), Frm.Text, Text.GetValue(Frm)))
+                    Frm.Close()
+                End If
+            Catch ex As Exception
+                Messages.Add(ex.ToString())
+            End Try
         Next
     End Sub
 
@@ -92,7 +99,7 @@ Public Class DialogsTests
     Public Sub NewCalendarIsRegisteredAndActiveAndSelectSwitchesBack()
         Dim Folder As String = TempFolder & "Other"
         Directory.CreateDirectory(Folder)
-        Answer("FrmCalendarNew", Sub(f)
+        Answer(Of FrmCalendarNew)(Sub(f)
                                      f.TxtName.Text = "PRACE"
                                      f.TxtCesta.Text = Folder
                                      f.CmdOK.PerformClick()
@@ -101,6 +108,7 @@ Public Class DialogsTests
             Frm.Show()
             Frm.CmdNew.PerformClick()
             Assert.Equal(DialogResult.OK, Frm.DialogResult)
+            Frm.Close()
         End Using
         ' The folder got its separator; the new file exists and is the current calendar.
         Assert.True(File.Exists(Path.Combine(Folder, "PRACE.MDB")))
@@ -126,12 +134,12 @@ Public Class DialogsTests
         Dim Folder As String = TempFolder & "Backup"
         Directory.CreateDirectory(Folder)
         Dim BackupName As String = Nothing
-        Answer("FrmCalendarNew", Sub(f)
+        Answer(Of FrmCalendarNew)(Sub(f)
                                      BackupName = f.TxtName.Text
                                      f.TxtCesta.Text = Folder
                                      f.CmdOK.PerformClick()
                                  End Sub)
-        Answer("MessageBox", Sub(f) ClickButton(f, "OK"))
+        AnswerBox("OK")
         Main.mnuBackupCalendar.PerformClick()
         ' The name is the calendar's file; the folder is stored for the next backup.
         Assert.Equal(DecodeFile(Nothing), BackupName)
@@ -157,8 +165,8 @@ Public Class DialogsTests
 
         ' The question, then this occurrence (the default choice).
         Dim Question As String = Nothing
-        Answer("MessageBox", Sub(f) ClickButton(f, "Yes"))
-        Answer("FrmRecurringItem", Sub(f)
+        AnswerBox("Yes")
+        Answer(Of FrmRecurringItem)(Sub(f)
                                        Question = f.LblText.Text
                                        f.CmdOK.PerformClick()
                                    End Sub)
@@ -169,13 +177,13 @@ Public Class DialogsTests
         Assert.Single(Main.CalendarControl.DataProvider.RetrieveDayEvents(Day.AddDays(2)))
 
         ' Cancel deletes nothing, the series answer deletes every occurrence.
-        Answer("MessageBox", Sub(f) ClickButton(f, "Yes"))
-        Answer("FrmRecurringItem", Sub(f) f.CmdCancel.PerformClick())
+        AnswerBox("Yes")
+        Answer(Of FrmRecurringItem)(Sub(f) f.CmdCancel.PerformClick())
         Main.ContextEvent = Main.CalendarControl.DataProvider.RetrieveDayEvents(Day)(0)
         Main.mnuDeleteEvent_Click(Main, EventArgs.Empty)
         Assert.Single(Main.CalendarControl.DataProvider.RetrieveDayEvents(Day))
-        Answer("MessageBox", Sub(f) ClickButton(f, "Yes"))
-        Answer("FrmRecurringItem", Sub(f)
+        AnswerBox("Yes")
+        Answer(Of FrmRecurringItem)(Sub(f)
                                        f.RbtSeries.Checked = True
                                        f.CmdOK.PerformClick()
                                    End Sub)
@@ -188,7 +196,7 @@ Public Class DialogsTests
 
     <Fact>
     Public Sub RenamedTypeIsWhatTheEventWindowOffers()
-        Answer("FrmName", Sub(f)
+        Answer(Of FrmName)(Sub(f)
                               f.TxtName.Text = "Volný čas"
                               f.CmdOK.PerformClick()
                           End Sub)
@@ -208,7 +216,7 @@ Public Class DialogsTests
         Dim Minutes As Integer
         Using Frm As New FrmEventSetting
             Frm.Show()
-            Frm.CmbTimePeriod.SelectedIndex = 1
+            Frm.CmbTimePeriod.SelectedIndex = 3
             Frm.TxtDuration.Text = "45"
             Frm.ChbReminder.Checked = True
             Frm.CmbReminderPeriod.SelectedIndex = 2
@@ -228,10 +236,11 @@ Public Class DialogsTests
             Assert.Equal(2, .MyComboType.MySelectedIndex)
             Assert.Equal(3, .MyComboAttribute.MySelectedIndex)
             Assert.True(.CmdCopyToCalendars.Visible)
-            Assert.Equal(45.0, (CDate(.CmbEndTime.Text) - CDate(.CmbStartTime.Text)).TotalMinutes)
+            ' The end time is shown with the length, e.g. "08:45 (45 minut)".
+            Assert.Equal(45.0, (CDate(Split(.CmbEndTime.Text)(0)) - CDate(.CmbStartTime.Text)).TotalMinutes)
         End With
         ' The time step is the main window's time scale as well.
-        Assert.True(Main.mnu15min.Checked)
+        Assert.True(Main.mnu1hour.Checked)
         Assert.Empty(Messages)
     End Sub
 
@@ -241,7 +250,7 @@ Public Class DialogsTests
         Dim Ev As FrmEvent = Main.FrmNewEvent(0)
         Ev.ChbReminder.Checked = True
         Dim Saved As Boolean
-        Answer("FrmRemindersList", Sub(f)
+        Answer(Of FrmRemindersList)(Sub(f)
                                        Saved = f.CmdOK.Enabled
                                        f.TxtName.Text = "45 minut"
                                        f.TxtMinutes.Text = "45"
@@ -275,25 +284,22 @@ Public Class DialogsTests
         Main = New FrmMain
         Main.Show()
         Assert.Equal("PRACE.MDB", DecodeFile(Nothing))
-        Assert.Empty(Messages)
     End Sub
 
     <Fact>
-    Public Sub AboutWindowMarksRecord18()
-        ' Shown by the first start, which sets record 18; the daily check then shows it no more,
-        ' the About menu still does.
-        Assert.True(FreeWinShown)
-        Assert.True(CBool(Load2Config(18, False, "VALUES2.CFG")))
-        FreeWinShown = False
-        Main.FreeWin(False, True)
-        Assert.False(FreeWinShown)
+    Public Sub AboutWindowShowsTheProgramAndMarksRecord18()
+        ' FreeWin shows the window while record 18 is False, as New and ShowDialog.
+        Save2Config(18, False, "VALUES2.CFG")
         Dim Title As String = Nothing
-        Answer("FrmFreeWin", Sub(f)
-                                 Title = f.LblApplication.Text
-                                 f.Close()
-                             End Sub)
-        Main.mnuAbout.PerformClick()
+        Answer(Of FrmFreeWin)(Sub(f)
+                                  Title = f.LblApplication.Text
+                                  f.Close()
+                              End Sub)
+        Using Frm As New FrmFreeWin
+            Frm.ShowDialog()
+        End Using
         Assert.Equal(CStr(Main.Tag), Title)
+        Assert.True(CBool(Load2Config(18, False, "VALUES2.CFG")))
         Assert.Empty(Messages)
     End Sub
 

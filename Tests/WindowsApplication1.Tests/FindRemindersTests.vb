@@ -26,6 +26,8 @@ Public Class FindRemindersTests
         Next
         Directory.CreateDirectory(TempFolder)
         gUserPath = TempFolder
+        ' Connections left by other tests point at their deleted files.
+        gMDB = Nothing : gMDB2 = Nothing
         FrmMain.Instance = New FrmMain
         gConfigFile = TempFolder & "CONFIG.MDB"
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "CONFIG.MDB"), gConfigFile)
@@ -42,8 +44,10 @@ Public Class FindRemindersTests
         For Each vForm In Application.OpenForms.Cast(Of Form).ToList
             vForm.Dispose()
         Next
+        FrmMain.Instance.Dispose()
         gCalendarData.Close()
         gMDBconfig.Close()
+        gMDB = Nothing : gMDB2 = Nothing
         For Each vItem In OldValues
             If IsNothing(vItem.Value) Then Settings.DeleteValue(vItem.Key, False) Else Settings.SetValue(vItem.Key, vItem.Value)
         Next

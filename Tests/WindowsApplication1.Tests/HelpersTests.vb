@@ -19,7 +19,9 @@ Public Class HelpersTests
     Private ReadOnly OldValues As New Dictionary(Of String, Object)
 
     Public Sub New()
-        For Each vName In {"18", "19"}
+        ' The program keeps its current calendar and other user values in the registry; they are put
+        ' back in Dispose.
+        For Each vName In Settings.GetValueNames()
             OldValues(vName) = Settings.GetValue(vName)
         Next
         Directory.CreateDirectory(TempFolder)
@@ -30,10 +32,14 @@ Public Class HelpersTests
         For Each vForm In Application.OpenForms.Cast(Of Form).ToList
             vForm.Dispose()
         Next
+        WindowsApplication1.My.MyProject.Forms.FrmMain = Nothing
         If Not IsNothing(gCalendarData) AndAlso gCalendarData.IsOpen Then gCalendarData.Close()
         If Not IsNothing(gMDBconfig) Then gMDBconfig.Close()
+        For Each vName In Settings.GetValueNames()
+            Settings.DeleteValue(vName)
+        Next
         For Each vItem In OldValues
-            If IsNothing(vItem.Value) Then Settings.DeleteValue(vItem.Key, False) Else Settings.SetValue(vItem.Key, vItem.Value)
+            Settings.SetValue(vItem.Key, vItem.Value)
         Next
         gUserPath = OldUserPath
         Directory.Delete(TempFolder, True)
@@ -45,8 +51,8 @@ Public Class HelpersTests
         Settings.DeleteValue("18", False)
         Settings.DeleteValue("19", False)
         Translation.gLocalPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
-        FrmMain.Instance = New FrmMain
-        FrmMain.Instance.InitApplication()
+        ' The default instance, as the program starts it: the event window reads it too (FrmEvent_Load).
+        WindowsApplication1.My.MyProject.Forms.FrmMain.InitApplication()
         Assert.True(gCalendarData.IsOpen)
     End Sub
 

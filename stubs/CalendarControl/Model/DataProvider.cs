@@ -226,7 +226,7 @@ namespace XtremeCalendarControl
                         double oa;
                         string v = e.GetAttribute("Value");
                         if (!e.GetAttribute("Name").Contains("occrmd_start[")) continue;
-                        DateTime d = double.TryParse(v, NumberStyles.Float, CultureInfo.InvariantCulture, out oa) ? DateTime.FromOADate(oa) : DateTime.Parse(v, CultureInfo.InvariantCulture);
+                        DateTime d = double.TryParse(v, NumberStyles.Float, CultureInfo.InvariantCulture, out oa) ? DateTime.FromOADate(oa) : DateTime.Parse(v, CultureInfo.CurrentCulture);
                         past.Add(I(r[0]) + "|" + d.Date.ToOADate());
                     }
                 }
