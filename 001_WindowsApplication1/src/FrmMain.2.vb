@@ -74,6 +74,7 @@ Partial Public Class FrmMain
         mnuStatusBar.Checked = LoadConfig(13) : StatusBar.Visible = mnuStatusBar.Checked
 
         Dim vCalendar As Boolean = InitCalendar(True)
+        DatePicker.AttachToCalendar(CalendarControl)
 
         For vRecord As Integer = 20 To 128
             Select Case vRecord

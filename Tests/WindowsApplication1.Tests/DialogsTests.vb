@@ -303,4 +303,40 @@ Public Class DialogsTests
         Assert.Empty(Messages)
     End Sub
 
+    ''' <summary>
+    ''' The update check as mnuUpdate_Click posts it, answered by the web server stand-in that a
+    ''' proxy setting puts in place of the program's server: "1" only for a newer version.
+    ''' </summary>
+    <Fact>
+    Public Sub UpdateCheckOffersTheWebPageOnlyForANewerVersion()
+        Assert.StartsWith("1", CheckForUpdate("9.9.9"))
+        Assert.StartsWith("0", CheckForUpdate(GetAppVersion(Main.Tag)))
+        Assert.Empty(Messages)
+    End Sub
+
+    Private Function CheckForUpdate(ByVal pLatest As String) As String
+        Dim Listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Listener.Start()
+        Dim Port As Integer = CType(Listener.LocalEndpoint, Net.IPEndPoint).Port
+        Listener.Stop()
+        Dim Script As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "server.py")
+        Using Server As Process = Process.Start(New ProcessStartInfo("python3", String.Format("""{0}"" --port {1} --latest {2} --errors ""{3}errors.log""", Script, Port, pLatest, TempFolder)) With {.UseShellExecute = False})
+            Try
+                For Wait As Integer = 1 To 50
+                    Try
+                        Using Client As New Net.Sockets.TcpClient("127.0.0.1", Port) : End Using
+                        Exit For
+                    Catch ex As Net.Sockets.SocketException
+                        Threading.Thread.Sleep(100)
+                    End Try
+                Next
+                Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:" & Port)
+                Return HttpProtocol("last_version_utf8.php", "app=" & Web.HttpUtility.UrlEncode("dayorganizer.exe") & "&version=" & Web.HttpUtility.UrlEncode(GetAppVersion(Main.Tag)), False, Nothing)
+            Finally
+                Net.WebRequest.DefaultWebProxy = Nothing
+                Server.Kill()
+            End Try
+        End Using
+    End Function
+
 End Class

@@ -1,5 +1,6 @@
 // Stand-in for the calendar ActiveX date picker (AxDatePicker): RowCount months one under another,
-// optional week numbers and a today button; clicking a day selects it (Selection.Blocks(0)).
+// optional week numbers and a today button; clicking a day selects it (Selection.Blocks(0)). Attached to
+// a calendar, a clicked day is shown there as a single day and the selection follows the shown days.
 using System;
 using System.Drawing;
 using System.Globalization;
@@ -28,6 +29,19 @@ namespace AxXtremeCalendarControl
         public int FirstWeekOfYearDays { get; set; } = 1;
         public string TextTodayButton { get { return textToday; } set { textToday = value; Invalidate(); } }
         public DatePickerSelection Selection { get; }
+        AxCalendarControl calendar;
+
+        public void AttachToCalendar(AxCalendarControl calendarControl)
+        {
+            calendar = calendarControl;
+            calendar.ViewChanged += (s, e) =>
+            {
+                CalendarView view = calendar.ActiveView;
+                Selection.Blocks(0).DateBegin = view.Days(0).Date;
+                Selection.Blocks(0).DateEnd = view.Days(view.DaysCount - 1).Date;
+                Invalidate();
+            };
+        }
 
         static DayOfWeek FirstDay { get { return CultureInfo.CurrentCulture.DateTimeFormat.FirstDayOfWeek; } }
         int WeekW { get { return showWeekNumbers ? 24 : 0; } }
@@ -97,7 +111,14 @@ namespace AxXtremeCalendarControl
                     {
                         DateTime month = firstMonth.AddMonths(m), d = GridStart(month).AddDays(i);
                         if (d.Month == month.Month && DayRect(m, i).Contains(e.Location))
+                        {
                             Selection.Blocks(0).DateBegin = Selection.Blocks(0).DateEnd = d;
+                            if (calendar != null)
+                            {
+                                calendar.ActiveView.ShowDay(d, true);
+                                calendar.ViewType = CalendarViewType.xtpCalendarDayView;
+                            }
+                        }
                     }
             Invalidate();
         }
