@@ -324,6 +324,10 @@ Public Class FrmEvent
 
     Private Sub TxtSubject_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtSubject.TextChanged
         Try
+            ' A RichTextBox on Windows raises TextChanged only once its handle exists; Mono raises
+            ' it for text set before Load too (ModifyEvent), before SetMainHeightTop has stored the
+            ' row positions, which would move the rows to the top.
+            If Not TxtSubject.IsHandleCreated Then Exit Sub
             BodyHeight = TxtBody.Height + TxtSubject.Height - SubjectHeight - ActualSubjectHeight(False)
             ChangeSubjectHeight(True)
             ControlChangedEvent()
